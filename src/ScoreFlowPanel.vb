@@ -74,5 +74,9 @@ Public Class ScoreFlowPanel
             g.DrawString(score, scoreFont, textBrush, x, If(indicator.Team = TeamType.TeamA, rowAY, rowBY))
         Next
 
+        scoreFont.Dispose()
+        linePen.Dispose()
+        dotBrush.Dispose()
+        textBrush.Dispose()
     End Sub
 End Class
