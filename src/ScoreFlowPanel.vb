@@ -46,7 +46,7 @@ Public Class ScoreFlowPanel
             End If
         Next
 
-        ' Updated layout spacing
+        ' Layout spacing
         Dim startX = 10
         Dim horizontalSpacing = 40
         Dim rowAY = 20
